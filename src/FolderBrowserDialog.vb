@@ -23,7 +23,7 @@ Public Class FolderBrowserDialog
     ''' call.
     ''' </summary>
     Protected Declare Unicode Function FentaToOpenFolderDialog Lib "Plugins\x86\fentaToUtil.DLL" _
-     (ByVal wnd As IntPtr, ByVal title As String, ByVal folder As String, _
+     (ByVal wnd As IntPtr, <MarshalAs(UnmanagedType.LPWStr)> ByVal title As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal folder As String, _
       ByVal filename As StringBuilder, ByVal length As Integer, ByVal flag As Integer) As Boolean
 
 
