@@ -7,7 +7,6 @@
 #include <sys/stat.h>
 #include <uchar.h>
 
-/* Converts n bytes of in into out, at most size bytes; returns the bytes written or (size_t)-1. */
 static size_t conv(const char *to, const char *from, char *in, size_t n, char *out, size_t size)
 {
     iconv_t cd = iconv_open(to, from);
